@@ -11,10 +11,10 @@ Imports CODERiT.Logger.v._3._5
 Class Program
 
 #Region "Application Static Member Access"
-    Private Shared __UnInstallerIniLoader As UninstallerINI
+    Private Shared _UnInstallerIniLoader As UninstallerINI
     Public Shared ReadOnly Property UnInstallerIniLoader() As UninstallerINI
         Get
-            Return __UnInstallerIniLoader
+            Return _UnInstallerIniLoader
         End Get
     End Property
     Public Shared ReadOnly Property ApplicationPath() As String
@@ -26,10 +26,10 @@ Class Program
     End Property
 #End Region
 
-    Private Shared ____Logger As Log1 = New Log1(GetType(Program)).Load(Log1.Modes.RootLog, True)
+    Private Shared _Logger As Log1 = New Log1(GetType(Program)).Load(Log1.Modes.RootLog, True)
     Public Shared ReadOnly Property Logger() As Log1
         Get
-            Return Program.____Logger
+            Return Program._Logger
         End Get
     End Property
 
@@ -39,7 +39,7 @@ Class Program
         ' Relative paths then resolve against the executable's folder.
         ChDir(FileIO.FileSystem.GetParentPath(Application.ExecutablePath))
 
-        __UnInstallerIniLoader = New UninstallerINI(String.Format("{0}\UninstallerINI.ini", Application.StartupPath))
+        _UnInstallerIniLoader = New UninstallerINI(String.Format("{0}\UninstallerINI.ini", Application.StartupPath))
 
 
         ' Only the temporary copy takes the Else branch, so the relaunched copy opens the window
