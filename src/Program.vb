@@ -60,7 +60,7 @@ Class Program
             ' The whole folder is copied, so the ini file travels with the executable, into a new
             ' folder of random name that no other user can have made first.
             Dim TempFolder As String = GetRandomFileName()
-            FileIO.FileSystem.CopyDirectory(FileIO.FileSystem.GetParentPath(System.Windows.Forms.Application.ExecutablePath), "C:\Windows\Temp\" & TempFolder & "\" & EIO.GetDirectoryName(System.Windows.Forms.Application.ExecutablePath, False), True)
+            FileIO.FileSystem.CopyDirectory(FileIO.FileSystem.GetParentPath(Application.ExecutablePath), "C:\Windows\Temp\" & TempFolder & "\" & EIO.GetDirectoryName(Application.ExecutablePath, False), True)
 
             ' Command passes the same command line to the copy.
             Process.Start(String.Format("C:\Windows\Temp\{2}\{0}\{1}", EIO.GetDirectoryName(Application.ExecutablePath, False), EIO.getFileName(Application.ExecutablePath), TempFolder), Command)
